@@ -1,0 +1,57 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents COMPortsBox As ComboBox
+    Friend WithEvents LabelStatus As Label
+    Friend WithEvents ButtonShowDeviceInfo As Button
+    Friend WithEvents Label5 As Label
+    Friend WithEvents ITLA_LabelMaxChannelNumber As Label
+    Friend WithEvents ITLA_LabelMinGridSpacing As Label
+    Friend WithEvents ITLA_LabelMaxFrequency As Label
+    Friend WithEvents ITLA_LabelMinFrequency As Label
+    Friend WithEvents ITLA_LabelMaxOpticalPower As Label
+    Friend WithEvents ITLA_LabelMinOpticalPower As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents ITLA_TargetPowerSoll As TextBox
+    Friend WithEvents ITLA_CHANNELsoll As TextBox
+    Friend WithEvents ITLA_TargetPowerIst As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents Label20 As Label
+    Friend WithEvents ITLA_POWERdec As Button
+    Friend WithEvents ITLA_POWERinc As Button
+    Friend WithEvents ITLA_CHANNELdec As Button
+    Friend WithEvents ITLA_CHANNELinc As Button
+    Friend WithEvents ITLA_POWERsend As Button
+    Friend WithEvents ITLA_CHANNELsend As Button
+    Friend WithEvents CloseButton As Button
+    Friend WithEvents Button_L1_Enable As Button
+    Friend WithEvents Button_L2_Enable As Button
+    Friend WithEvents Label_L1_POWERist As Label
+    Friend WithEvents Label_L1_FREQist As Label
+    Friend WithEvents Label_L2_FREQist As Label
+    Friend WithEvents Label_L2_POWERist As Label
+    Friend WithEvents GroupBox_Laser1 As GroupBox
+    Friend WithEvents GroupBox_Laser2 As GroupBox
+    Friend WithEvents ITLA_CHANNEList As Label
+    Friend WithEvents ITLA_LabelCurGridSpacing As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents ITLA_GroupBoxTuning As GroupBox
+    Friend WithEvents ITLA_WhisperIst As Label
+    Friend WithEvents ITLA_WhisperSend As Button
+    Friend WithEvents ITLA_WhisperSoll As TextBox
+    Friend WithEvents Label16 As Label
+    Friend WithEvents ITLA_FShiftist As Label
+    Friend WithEvents ITLA_FShiftSend As Button
+    Friend WithEvents ITLA_FShiftSoll As TextBox
+    Friend WithEvents Label14 As Label
+    Friend WithEvents ITLA_GridSpacingDec As Button
+    Friend WithEvents ITLA_GridSpacingInc As Button
+    Friend WithEvents ITLA_GridSpacingSend As Button
+    Friend WithEvents ITLA_GridSpacingSoll As TextBox
+    Friend WithEvents ITLA_GridSpacingIst As Label
+End Class
