@@ -184,6 +184,7 @@ Partial Public Class Form1
                 Next
             End If
             If IPValid Then
+                My.Settings.LastIpAddress = TextBoxLanDevice.Text
                 WP.DevLU.LastDeviceIP = TextBoxLanDevice.Text
                 WP.DevLU.ConnectLAN = True
             End If

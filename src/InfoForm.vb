@@ -1,0 +1,3 @@
+Public Class InfoForm
+
+End Class
