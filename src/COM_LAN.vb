@@ -149,7 +149,7 @@ Public Class COM_LAN
         For i As Integer = 1 To bytesRec4 \ 2
             RegData(i - 1) = ANS((i - 1) * 2) * 256 + ANS((i - 1) * 2 + 1)
         Next
-        Return 0
+        Return bytesRec4
     End Function
     Public Function ReadRegisterBurst(ByRef Dev As Form1.DeviceParams, ByVal RegAddr As UInt16, ByVal RegStart As UInt16, ByVal RegStop As UInt16, ByVal RegData As UInt16, ByRef BurstArr() As UInt16) As Integer
         Dim stat As Integer = -2
@@ -178,11 +178,13 @@ Public Class COM_LAN
                 WriteRegister(Dev.lanDev, &H26B, RegStop)
                 Threading.Thread.Sleep(10)
                 ' Only these two values of RegData start a transfer; any other value writes no
-                ' trigger, and every wait times out.
+                ' trigger and ends the pass.
                 If RegData = &H2E7 Then
                     WriteRegister(Dev.lanDev, &H268, &H6A8B)
                 ElseIf RegData = &H2E5 Then
                     WriteRegister(Dev.lanDev, &H268, &H6A8C)
+                Else
+                    Exit Do
                 End If
 
                 Dim timeout As Integer = 0
@@ -200,6 +202,9 @@ Public Class COM_LAN
                         BurstArr(k) = Targetbuffer(2 * k) + Targetbuffer(2 * k + 1) * 256
                     Next
                     stat = 1
+                ElseIf Dev.lanDev.Available = 0 Then
+                    ' Nothing arrived within the wait: the pass ends.
+                    Exit Do
                 End If
 
                 nbOfSequences += 1
@@ -254,6 +259,8 @@ Public Class COM_LAN
                     ' allocated above.
                     BurstArr = Targetbuffer
                     stat = 1
+                ElseIf Dev.lanDev.Available = 0 Then
+                    Exit Do
                 End If
                 nbOfSequences += 1
             Loop
@@ -304,9 +311,11 @@ Public Class COM_LAN
                 BurstArr(4 * CurrentPacket + 4 * i + 3) = CType(TargetArr(8 * i + 6) * 256, UInt16) + TargetArr(8 * i + 7)
             Next
             CurrentPacket += requestSize
+            If RetVal <> 1 Then Exit While
         End While
 
-        ' Only the status of the last chunk is returned; NumAddr = 0 sends nothing and returns -2.
+        ' The first failed chunk ends the read and its status is returned; NumAddr = 0 sends
+        ' nothing and returns -2.
         ReadRegisterHS = RetVal
     End Function
     Private Function ReadRegisterHSLAN_requestpackets(ByRef Dev As Form1.DeviceParams, ByVal startaddrseq As UInt32, ByVal PacketsinthisSequence As Integer, ByRef Res() As Byte) As Integer
@@ -357,6 +366,7 @@ Public Class COM_LAN
                 Timeout += 1
                 Threading.Thread.Sleep(1)
             End While
+            BytesRecLocal = 0
             If Dev.lanDev.Available > 0 Then
                 BytesRecLocal = Dev.lanDev.Receive(Targetbuffer)
                 Status = 1
@@ -366,6 +376,8 @@ Public Class COM_LAN
             Array.Copy(Targetbuffer, 0, Res, bytesRec2, BytesRecLocal)
             bytesRec2 += BytesRecLocal
         End While
+        ' Fewer bytes than asked for when the wait ran out is a failed read.
+        If bytesRec2 < (PacketsinthisSequence * 8) Then Status = -1
 
         Return Status
 

@@ -160,7 +160,7 @@ Partial Public Class Form1
                 If WP.LU_CurrentWhisper(0) = 2 Then
                     ITLA_WhisperIst.Text = Format(1, "(0)")
                 Else
-                    ITLA_WhisperIst.Text = Format(2, "(0)")
+                    ITLA_WhisperIst.Text = Format(0, "(0)")
                 End If
 
             End If
@@ -498,7 +498,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ITLA_CHANNELsend_Click(sender As Object, e As EventArgs) Handles ITLA_CHANNELsend.Click
-        ChannelSend(ITLA_CHANNELsoll.Text)
+        ChannelSend(Math.Min(&HFFFF, Val(ITLA_CHANNELsoll.Text)))
     End Sub
     Private Sub ITLA_CHANNELinc_Click(sender As Object, e As EventArgs) Handles ITLA_CHANNELinc.Click
         Dim ChNr As Integer

@@ -11,10 +11,10 @@ Partial Public Class Form1
     Private Function SetGrid(DesiredGrid As Double) As Double     'steps of 100MHz
         'CODE in STM32 F100: Grid := (UINT16) ((double) LU_GridSpacing * 10.0 / (double) LU_MinimumGridSpacing[Laser] + 0.5);
         Dim LaserNo As Integer = Convert.ToInt32(NumericUpDownLaserNr.Value - 1)
-        ' CInt rounds half to even. A negative result, or one above 65535, throws
-        ' OverflowException when assigned to UInt16. Example: minimum 5 and input 12.34 give
-        ' 24.68, which rounds to 25 steps.
-        Dim NewGrid As UInt16 = CInt(10 * DesiredGrid / WP.LU_MinimumGridSpacing(LaserNo))
+        ' CInt rounds half to even. The steps are capped so that steps times the minimum spacing
+        ' fits the UInt16 register. Example: minimum 5 and input 12.34 give 24.68, which rounds
+        ' to 25 steps.
+        Dim NewGrid As UInt16 = CInt(Math.Min(&HFFFF \ WP.LU_MinimumGridSpacing(LaserNo), 10 * DesiredGrid / WP.LU_MinimumGridSpacing(LaserNo)))
         ' Zero steps is never written, so an empty or tiny entry becomes one step.
         If NewGrid = 0 Then NewGrid = 1
         ' The request snaps to a multiple of a tenth of the minimum spacing. The example returns
@@ -67,9 +67,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ITLA_FShiftSend_Click(sender As Object, e As EventArgs) Handles ITLA_FShiftSend.Click
-        ' The text converts implicitly to UInt16, so an empty entry or one with a minus sign
-        ' throws. Values above 240 are passed on unchanged.
-        FShiftSend(ITLA_FShiftSoll.Text)      'unit: 0..240  -> -2.00..+2.00 MHz
+        ' An empty entry or one with a minus sign gives 0, and the value is capped at &HFFFF before
+        ' narrowing to UInt16. Values above 240 are passed on unchanged.
+        FShiftSend(Math.Min(&HFFFF, Math.Max(0, Val(ITLA_FShiftSoll.Text))))      'unit: 0..240  -> -2.00..+2.00 MHz
     End Sub
 
     Private Sub FShiftSend(ShiftVal As UInt16)
@@ -88,7 +88,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ITLA_WhisperSend_Click(sender As Object, e As EventArgs) Handles ITLA_WhisperSend.Click
-        Dim value As UInt16 = WhisperSend(Val(ITLA_WhisperSoll.Text))       'unit: 0/1  -> 0..1
+        Dim value As UInt16 = WhisperSend(Math.Min(&HFFFF, Val(ITLA_WhisperSoll.Text)))       'unit: 0/1  -> 0..1
         ITLA_WhisperSoll.Text = value
     End Sub
 
@@ -141,14 +141,14 @@ Partial Public Class Form1
 
     Private Sub EnablePanels()
         LabelLaserNr.Text = "Module " & NumericUpDownLaserNr.Value & ":"
-        ' LaserIsDFB needs an entry for each selectable module. Exactly one of the two panels is
-        ' enabled at a time.
+        ' LaserIsDFB needs an entry for each selectable module. At most one of the two panels is
+        ' enabled at a time, the ITLA panel only once a device is connected and its limits are read.
         If LaserIsDFB(Convert.ToInt32(NumericUpDownLaserNr.Value - 1)) Then
             Panel_DFB.Enabled = True
             Panel_ITLA.Enabled = False
         Else
             Panel_DFB.Enabled = False
-            Panel_ITLA.Enabled = True
+            Panel_ITLA.Enabled = WP.DevLU.IsConnectedByUSB2 Or WP.DevLU.IsConnectedByLAN
         End If
     End Sub
 

@@ -373,7 +373,7 @@ Partial Public Class Form1
                     ' both copies so the UI shows it.
                     If (rb.LU_Reg(Reg_Idx) <> rb.UI_Reg(Reg_Idx)) And (Not param.DevLU.Init_Finished) Then
                         Write = True
-                        Comm.WriteRegister(param.DevLU, Reg_Idx, rb.UI_Reg(Reg_Idx))
+                        If Comm.WriteRegister(param.DevLU, Reg_Idx, rb.UI_Reg(Reg_Idx)) < 1 Then Exit Sub
                         rb.LU_Reg(Reg_Idx) = rb.UI_Reg(Reg_Idx)
                     Else
                         ' Updating UI_Reg as well keeps a value changed on the device from being

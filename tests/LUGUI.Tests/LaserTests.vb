@@ -68,6 +68,9 @@ Public Class LaserTests
             S.Main.ITLA_CHANNELinc.PerformClick()
             Session.WaitForText(S.Main.ITLA_CHANNEList, "(2)")
             Assert.Equal(2US, S.Unit.Registers(176))
+            ' An empty box counts as 0.
+            Session.Send(S.Main.ITLA_CHANNELsoll, "", S.Main.ITLA_CHANNELsend)
+            Session.WaitForText(S.Main.ITLA_CHANNEList, "(1)")
         End Using
     End Sub
 
@@ -92,6 +95,8 @@ Public Class LaserTests
     <Fact>
     Public Sub GridSpacing_SnapsToMultiplesOfMinimumSpacing()
         Using S As New Session()
+            ' Before a connection, with no minimum spacing read yet, the buttons are off.
+            Assert.False(S.Main.ITLA_GridSpacingInc.Enabled)
             S.ConnectLan()
             Session.Send(S.Main.ITLA_GridSpacingSoll, "30", S.Main.ITLA_GridSpacingSend)
             Assert.Equal("25.0", S.Main.ITLA_GridSpacingSoll.Text)
@@ -105,6 +110,9 @@ Public Class LaserTests
             Session.Send(S.Main.ITLA_GridSpacingSoll, "0", S.Main.ITLA_GridSpacingSend)
             Session.WaitForText(S.Main.ITLA_GridSpacingIst, "12.5 GHz")
             Assert.Equal(125US, S.Unit.Registers(180))
+            ' The steps are capped so that the spacing fits the register.
+            Session.Send(S.Main.ITLA_GridSpacingSoll, "10000", S.Main.ITLA_GridSpacingSend)
+            Session.WaitForText(S.Main.ITLA_GridSpacingIst, "6550.0 GHz")
         End Using
     End Sub
 
@@ -115,6 +123,10 @@ Public Class LaserTests
             Session.Send(S.Main.ITLA_FShiftSoll, "120", S.Main.ITLA_FShiftSend)
             Session.WaitForText(S.Main.ITLA_FShiftist, "(120)")
             Assert.Equal(120US, S.Unit.Registers(226))
+            ' The key filter lets a minus sign through; a negative entry gives 0.
+            Session.Send(S.Main.ITLA_FShiftSoll, "-5", S.Main.ITLA_FShiftSend)
+            Session.WaitForText(S.Main.ITLA_FShiftist, "(0)")
+            Assert.Equal(0US, S.Unit.Registers(226))
         End Using
     End Sub
 
@@ -122,7 +134,7 @@ Public Class LaserTests
     Public Sub Whisper_IsClampedToOne()
         Using S As New Session()
             S.ConnectLan()
-            Session.Send(S.Main.ITLA_WhisperSoll, "10", S.Main.ITLA_WhisperSend)
+            Session.Send(S.Main.ITLA_WhisperSoll, "100000", S.Main.ITLA_WhisperSend)
             Assert.Equal("1", S.Main.ITLA_WhisperSoll.Text)
             Session.WaitFor(Function() S.Main.WP.LU_CurrentWhisper(0) = 1, "whisper read back")
             Assert.Equal(1US, S.Unit.Registers(236))

@@ -73,7 +73,7 @@ Public Class ProgramTests
             Dim Lan As New COM_LAN
 
             Dim Values() As UInt16 = Nothing
-            Lan.ReadRegister(Dev, New UInt16() {2, 64, 65}, Values)
+            Assert.Equal(6, Lan.ReadRegister(Dev, New UInt16() {2, 64, 65}, Values))
             Assert.Equal(New UInt16() {2, &H1010, 4711}, Values)
 
             Dim Burst(6) As UInt16
@@ -98,5 +98,35 @@ Public Class ProgramTests
             Dev.lanDev.Close()
             Unit.Stop()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub BlockReads_GiveUp_WhenDeviceAnswersPartlyOrNotAtAll()
+        Dim Listener As New TcpListener(IPAddress.Loopback, 0)
+        Listener.Start()
+        Dim Dev As New Form1.DeviceParams
+        Dev.lanDev = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+        Dev.lanDev.Connect(Listener.LocalEndpoint)
+        Using Unit As Socket = Listener.AcceptSocket()
+            Dim Lan As New COM_LAN
+            ' One packet of the two asked for arrives, then nothing.
+            Unit.Send(New Byte() {0, 1, 0, 2, 0, 3, 0, 4})
+            Dim Packets(7) As UInt16
+            Assert.Equal(-1, Lan.ReadRegisterHS(Dev, 0, 2, Packets))
+            Assert.Equal(New UInt16() {1, 2, 3, 4, 0, 0, 0, 0}, Packets)
+
+            ' A silent device ends each pass after one wait; a trigger value that starts no
+            ' transfer ends it at once.
+            Dim Frame() As Byte = Nothing
+            Dim FrameRead As Task(Of Integer) = Task.Run(Function() Lan.ReadRegisterFr(Dev, 0, Frame))
+            Assert.True(FrameRead.Wait(TimeSpan.FromSeconds(60)))
+            Assert.Equal(-2, FrameRead.Result)
+            Dim Burst(6) As UInt16
+            Dim BurstRead As Task(Of Integer) = Task.Run(Function() Lan.ReadRegisterBurst(Dev, 0, 176, 182, 0, Burst))
+            Assert.True(BurstRead.Wait(TimeSpan.FromSeconds(10)))
+            Assert.Equal(-2, BurstRead.Result)
+        End Using
+        Dev.lanDev.Close()
+        Listener.Stop()
     End Sub
 End Class
