@@ -28,10 +28,10 @@ Public Class COM_LAN
             .ReceiveBufferSize = 32768
         }
 
-        Dim localEndPoint As New IPEndPoint(IPAddress.Parse(IP), 5025)
+        Dim remoteEndPoint As New IPEndPoint(IPAddress.Parse(IP), 5025)
 
         ' Waits at most 2 seconds for the connection attempt to complete.
-        Dim brc As Boolean = LocalSocket.BeginConnect(localEndPoint, Nothing, Nothing).AsyncWaitHandle.WaitOne(2000, False)
+        Dim brc As Boolean = LocalSocket.BeginConnect(remoteEndPoint, Nothing, Nothing).AsyncWaitHandle.WaitOne(2000, False)
         If Not brc Then
             ResStr = ResStr & "Handle not received."
         Else

@@ -3,7 +3,7 @@ Imports FTD2XX_NET
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub L1GridSpacingSoll_KeyDown(sender As Object, e As KeyEventArgs) Handles ITLA_GridSpacingSoll.KeyDown
+    Private Sub ITLA_GridSpacingSoll_KeyDown(sender As Object, e As KeyEventArgs) Handles ITLA_GridSpacingSoll.KeyDown
         ' KeyData includes modifiers, so Enter held with Shift or Ctrl does not send.
         If e.KeyData = Keys.Enter Then ITLA_GridSpacingSend_Click(sender, e)
     End Sub
@@ -127,7 +127,7 @@ Partial Public Class Form1
         Enable_Toggle(4)
     End Sub
 
-    Private Sub CLoseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
+    Private Sub CloseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
         Me.Close()
     End Sub
 

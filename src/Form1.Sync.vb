@@ -76,26 +76,26 @@ Partial Public Class Form1
                 ' The type string spans 16 registers of two characters each, high byte first,
                 ' giving 32 characters. For example, 0x4142 gives "AB".
                 For index As Integer = 0 To 15
-                    If Comm.ReadRegister(param.DevLU, CUShort(68 + index), Dummy1) < 1 Then
+                    If Comm.ReadRegister(param.DevLU, CUShort(68 + index), RegValue) < 1 Then
                         Exit Sub
                     End If
-                    param.LU_ModuleTypeString = param.LU_ModuleTypeString & Chr(CInt(Dummy1 >> 8)) & Chr(CInt(Dummy1 Mod 256))
+                    param.LU_ModuleTypeString = param.LU_ModuleTypeString & Chr(CInt(RegValue >> 8)) & Chr(CInt(RegValue Mod 256))
                 Next
 
                 If Comm.ReadRegister(param.DevLU, 65, param.LU_SerialNumber) < 1 Then
                     Exit Sub
                 End If
 
-                If Comm.ReadRegister(param.DevLU, 51, Dummy1) < 1 Then
+                If Comm.ReadRegister(param.DevLU, 51, RegValue) < 1 Then
                     Exit Sub
                 End If
                 ' The raw value is in sixteenths, so 400 reads as 25.
-                param.LU_BoardTemperature = Dummy1 / 16
+                param.LU_BoardTemperature = RegValue / 16
 
-                If Comm.ReadRegister(param.DevLU, 52, Dummy1) < 1 Then
+                If Comm.ReadRegister(param.DevLU, 52, RegValue) < 1 Then
                     Exit Sub
                 End If
-                param.LU_BoardTemperature2 = Dummy1 / 16
+                param.LU_BoardTemperature2 = RegValue / 16
                 ' Readings above 100 are shown as 0.
                 If param.LU_BoardTemperature2 > 100 Then
                     param.LU_BoardTemperature2 = 0
@@ -358,14 +358,14 @@ Partial Public Class Form1
 
             Reg_Idx = 0
 
-            For Each U_Laser As UInt16 In List
+            For Each RegOffset As UInt16 In List
 
                 For index As UInt16 = 1 To param.LU_NoOfLasers
                     ' For example, laser 2 with offset 52 gives 2 * 128 + 52 = 308.
-                    Reg_Idx = CUShort(index * 128 + U_Laser)
+                    Reg_Idx = CUShort(index * 128 + RegOffset)
                     ' The device value is read before the comparison, so every listed register is
                     ' read on every cycle. One failed read ends the whole cycle.
-                    If (Comm.ReadRegister(param.DevLU, Reg_Idx, Dummy1) < 1) Then
+                    If (Comm.ReadRegister(param.DevLU, Reg_Idx, RegValue) < 1) Then
                         Exit Sub
                     End If
                     ' When the UI copy differs and Init_Finished is false, the UI value is written
@@ -378,9 +378,9 @@ Partial Public Class Form1
                     Else
                         ' Updating UI_Reg as well keeps a value changed on the device from being
                         ' seen as a UI edit later.
-                        If (Dummy1 <> rb.LU_Reg(Reg_Idx)) Then
-                            rb.LU_Reg(Reg_Idx) = Dummy1
-                            rb.UI_Reg(Reg_Idx) = Dummy1
+                        If (RegValue <> rb.LU_Reg(Reg_Idx)) Then
+                            rb.LU_Reg(Reg_Idx) = RegValue
+                            rb.UI_Reg(Reg_Idx) = RegValue
                         End If
                     End If
                 Next

@@ -18,7 +18,7 @@ Partial Public Class Form1
     Public System_Filename As String = ""
     Public Load_Status As String = "Initialize..."
 
-    Private Dummy1 As UInt16
+    Private RegValue As UInt16
     Private Dummy2 As UInt16
     Private Const DFB_MAXCURR_uAx10 As Integer = 10400
     Private Const DFB_MINTEMP_mC As Integer = 9000
@@ -163,7 +163,7 @@ Partial Public Class Form1
     ''' This handler runs on the UI thread. DoEvents lets waiting UI messages, clicks included, run
     ''' inside this handler before it returns.
     ''' </summary>
-    Private Sub bgw_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles BGW.ProgressChanged
+    Private Sub BGW_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles BGW.ProgressChanged
         LabelStatus.Text = "Initializing: " & e.ProgressPercentage
         Application.DoEvents()
     End Sub
