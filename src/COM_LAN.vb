@@ -90,21 +90,21 @@ Public Class COM_LAN
     Public Function WriteRegister(ByRef Dev As Socket, ByVal RegAddr As UInt16, ByVal RegData As UInt16) As Integer
         ' Five-byte frame: a command byte, then the address and the data, each high byte first. No
         ' reply is read.
-        Dim REQ() As Byte = {&H57, CType(RegAddr >> 8, Byte) And &HFF, RegAddr Mod 256, CType(RegData >> 8, Byte) And &HFF, RegData Mod 256}
+        Dim REQ() As Byte = {&H57, RegAddr >> 8, RegAddr Mod 256, RegData >> 8, RegData Mod 256}
         Dev.Send(REQ)
         Return 1
     End Function
     Public Function ReadRegister(ByRef Dev As Socket, ByVal RegAddr As UInt16, ByRef RegData As UInt16) As Integer
         Dim ANS(1023) As Byte
 
-        Dim REQ() As Byte = {&H52, CType(RegAddr >> 8, Byte) And &HFF, RegAddr Mod 256}
+        Dim REQ() As Byte = {&H52, RegAddr >> 8, RegAddr Mod 256}
         Dim bytesRec3 As Integer = ReadRegister_RAW(Dev, REQ, ANS)
         If bytesRec3 >= 2 Then
             If bytesRec3 > 2 Then
                 MsgBox("bytesRec3(2) = " & bytesRec3)
             End If
             ' High byte first: bytes 0x12 and 0x34 give 0x1234 = 4660.
-            RegData = CType(ANS(0) * 256, UInt16) + ANS(1)
+            RegData = ANS(0) * 256 + ANS(1)
         Else
             RegData = 0
         End If
@@ -121,8 +121,8 @@ Public Class COM_LAN
         REQ(0) = &H4D : REQ(1) = RegCnt
 
         For i% = 1 To RegCnt
-            REQ(2 * i) = CType(RegAddr(i - 1) >> 8, Byte) And &HFF
-            REQ(2 * i + 1) = CType(RegAddr(i - 1) Mod 256, Byte)
+            REQ(2 * i) = RegAddr(i - 1) >> 8
+            REQ(2 * i + 1) = RegAddr(i - 1) Mod 256
         Next
 
         Dim retries As Integer = 0
@@ -305,10 +305,10 @@ Public Class COM_LAN
             For i As Integer = 0 To (requestSize - 1)
                 ' Each 8-byte packet becomes four high-byte-first values, so BurstArr must hold 4
                 ' * NumAddr elements.
-                BurstArr(4 * CurrentPacket + 4 * i) = CType(TargetArr(8 * i) * 256, UInt16) + TargetArr(8 * i + 1)
-                BurstArr(4 * CurrentPacket + 4 * i + 1) = CType(TargetArr(8 * i + 2) * 256, UInt16) + TargetArr(8 * i + 3)
-                BurstArr(4 * CurrentPacket + 4 * i + 2) = CType(TargetArr(8 * i + 4) * 256, UInt16) + TargetArr(8 * i + 5)
-                BurstArr(4 * CurrentPacket + 4 * i + 3) = CType(TargetArr(8 * i + 6) * 256, UInt16) + TargetArr(8 * i + 7)
+                BurstArr(4 * CurrentPacket + 4 * i) = TargetArr(8 * i) * 256 + TargetArr(8 * i + 1)
+                BurstArr(4 * CurrentPacket + 4 * i + 1) = TargetArr(8 * i + 2) * 256 + TargetArr(8 * i + 3)
+                BurstArr(4 * CurrentPacket + 4 * i + 2) = TargetArr(8 * i + 4) * 256 + TargetArr(8 * i + 5)
+                BurstArr(4 * CurrentPacket + 4 * i + 3) = TargetArr(8 * i + 6) * 256 + TargetArr(8 * i + 7)
             Next
             CurrentPacket += requestSize
             If RetVal <> 1 Then Exit While
@@ -345,14 +345,14 @@ Public Class COM_LAN
         Dim REGDATA_COMM As UInt16 = &H997E
 
         Dim Command(19) As Byte
-        Command(0) = &H57 : Command(1) = CType(REGADDR_CONF >> 8, Byte) And &HFF : Command(2) = REGADDR_CONF Mod 256
-        Command(3) = CType(CurrentStartAddLAN >> 8, Byte) And &HFF : Command(4) = CurrentStartAddLAN Mod 256
-        Command(5) = &H57 : Command(6) = CType(REGADDR_STARTADDLAN >> 8, Byte) And &HFF : Command(7) = REGADDR_STARTADDLAN Mod 256
-        Command(8) = CType(CurrentStartAddHS >> 8, Byte) And &HFF : Command(9) = CurrentStartAddHS Mod 256
-        Command(10) = &H57 : Command(11) = CType(REGADDR_STARTADDHIGHSPEED >> 8, Byte) And &HFF : Command(12) = REGADDR_STARTADDHIGHSPEED Mod 256
-        Command(13) = CType(CurrentNumPacks >> 8, Byte) And &HFF : Command(14) = CurrentNumPacks Mod 256
-        Command(15) = &H57 : Command(16) = CType(REGADDR_COMMONCONTROL >> 8, Byte) And &HFF : Command(17) = REGADDR_COMMONCONTROL Mod 256
-        Command(18) = CType(REGDATA_COMM >> 8, Byte) And &HFF : Command(19) = REGDATA_COMM Mod 256
+        Command(0) = &H57 : Command(1) = REGADDR_CONF >> 8 : Command(2) = REGADDR_CONF Mod 256
+        Command(3) = CurrentStartAddLAN >> 8 : Command(4) = CurrentStartAddLAN Mod 256
+        Command(5) = &H57 : Command(6) = REGADDR_STARTADDLAN >> 8 : Command(7) = REGADDR_STARTADDLAN Mod 256
+        Command(8) = CurrentStartAddHS >> 8 : Command(9) = CurrentStartAddHS Mod 256
+        Command(10) = &H57 : Command(11) = REGADDR_STARTADDHIGHSPEED >> 8 : Command(12) = REGADDR_STARTADDHIGHSPEED Mod 256
+        Command(13) = CurrentNumPacks >> 8 : Command(14) = CurrentNumPacks Mod 256
+        Command(15) = &H57 : Command(16) = REGADDR_COMMONCONTROL >> 8 : Command(17) = REGADDR_COMMONCONTROL Mod 256
+        Command(18) = REGDATA_COMM >> 8 : Command(19) = REGDATA_COMM Mod 256
 
         ' All four register writes go out in one 20-byte send as 5-byte write frames, with the
         ' &H268 write last, as in the burst and frame reads.

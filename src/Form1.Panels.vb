@@ -155,7 +155,7 @@ Partial Public Class Form1
                 Next
 
                 ITLA_GridSpacingIst.Text = Format(WP.LU_CurrentGridSpacing(0) / 10, "00.0 GHz")
-                ITLA_FShiftist.Text = Format(CInt(WP.LU_CurrentFShift(0)), "(0)")
+                ITLA_FShiftist.Text = Format(WP.LU_CurrentFShift(0), "(0)")
 
                 If WP.LU_CurrentWhisper(0) = 2 Then
                     ITLA_WhisperIst.Text = Format(1, "(0)")
@@ -354,7 +354,7 @@ Partial Public Class Form1
                 ITLA_CHANNEList.Text = Format(WP.LU_CurrentChannel(ChNr), "(0)")
                 ITLA_TargetPowerIst.Text = Format(WP.LU_TargetPower(ChNr) / 100, "(+0.00) dBm")
                 ITLA_GridSpacingIst.Text = Format(WP.LU_CurrentGridSpacing(ChNr) / 10, "00.0 GHz")
-                ITLA_FShiftist.Text = Format(CInt(WP.LU_CurrentFShift(ChNr)), "(0)")
+                ITLA_FShiftist.Text = Format(WP.LU_CurrentFShift(ChNr), "(0)")
                 ' A whisper reading of 2 is shown as (1).
                 If WP.LU_CurrentWhisper(ChNr) = 2 Then
                     ITLA_WhisperIst.Text = Format(1, "(0)")

@@ -79,7 +79,7 @@ Partial Public Class Form1
                     If Comm.ReadRegister(param.DevLU, CUShort(68 + index), RegValue) < 1 Then
                         Exit Sub
                     End If
-                    param.LU_ModuleTypeString = param.LU_ModuleTypeString & Chr(CInt(RegValue >> 8)) & Chr(CInt(RegValue Mod 256))
+                    param.LU_ModuleTypeString = param.LU_ModuleTypeString & Chr(RegValue >> 8) & Chr(RegValue Mod 256)
                 Next
 
                 If Comm.ReadRegister(param.DevLU, 65, param.LU_SerialNumber) < 1 Then
