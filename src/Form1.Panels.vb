@@ -394,7 +394,7 @@ Partial Public Class Form1
     'DFB Laser Panel
     Private Sub DFB_CurrentSoll_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DFB_CurrentSoll.KeyPress
         ' Only digits, comma, period and backspace get through. Every other key is dropped.
-        If InStr("0123456789,." & Chr(8), e.KeyChar) = 0 Then     'Chr(8)=Backspace
+        If InStr("0123456789,." & ChrW(Keys.Back), e.KeyChar) = 0 Then
             e.Handled = True
         End If
     End Sub
@@ -435,7 +435,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DFB_TemperatureSoll_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DFB_TemperatureSoll.KeyPress
-        If InStr("0123456789,." & Chr(8), e.KeyChar) = 0 Then     'Chr(8)=Backspace
+        If InStr("0123456789,." & ChrW(Keys.Back), e.KeyChar) = 0 Then
             e.Handled = True
         End If
     End Sub
@@ -472,7 +472,7 @@ Partial Public Class Form1
     'New ITLA Panel
     Private Sub ITLA_CHANNELsoll_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ITLA_CHANNELsoll.KeyPress
         ' Channels are whole numbers, so no decimal separators are allowed.
-        If InStr("0123456789" & Chr(8), e.KeyChar) = 0 Then     'Chr(8)=Backspace
+        If InStr("0123456789" & ChrW(Keys.Back), e.KeyChar) = 0 Then
             e.Handled = True
         End If
     End Sub
@@ -514,7 +514,7 @@ Partial Public Class Form1
 
     Private Sub ITLA_TargetPowerSoll_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ITLA_TargetPowerSoll.KeyPress
         ' Signs are allowed here since the target power is in dBm.
-        If InStr("0123456789,.+-" & Chr(8), e.KeyChar) = 0 Then     'Chr(8)=Backspace
+        If InStr("0123456789,.+-" & ChrW(Keys.Back), e.KeyChar) = 0 Then
             e.Handled = True
         End If
     End Sub
@@ -567,7 +567,7 @@ Partial Public Class Form1
         PowerSend(WP.LU_TargetPower(ChNr) - 10)
     End Sub
     Private Sub ITLA_GridSpacingSoll_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ITLA_GridSpacingSoll.KeyPress
-        If InStr("0123456789,." & Chr(8), e.KeyChar) = 0 Then     'Chr(8)=Backspace
+        If InStr("0123456789,." & ChrW(Keys.Back), e.KeyChar) = 0 Then
             e.Handled = True
         End If
     End Sub
