@@ -14,7 +14,6 @@ Partial Public Class Form1
     ''' updated for that cycle.
     ''' </summary>
     Public Sub SYNC(ByRef param As WorkParameters)
-        Dim Start_Time As Date = Now
         param.BGW_Status = 0
 
 
@@ -42,9 +41,9 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
-                While (Comm.ReadRegister(param.DevLU, 1, InitStatus) < 1)
+                If (Comm.ReadRegister(param.DevLU, 1, InitStatus) < 1) Then
                     Exit Sub
-                End While
+                End If
 
                 ' A nonzero register 1 means the unit is still initialising. Its high byte is
                 ' reported as progress, so 0x3200 reports 50.
