@@ -1,6 +1,6 @@
 ''' <summary>
-''' Jobs 2 to 5 and 7: the USB device list, connecting over USB and LAN through COM_DEV and SYNC,
-''' disconnecting, and the device info window.
+''' The USB device list, connecting over USB and LAN through COM_DEV and SYNC, disconnecting, and
+''' the device info window.
 ''' </summary>
 Public Class ConnectionTests
 

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Jobs 6 and 8 to 16: live readings and each laser setting, from the control to the unit's
-''' register and back to the label after the next worker pass.
+''' Live readings and each laser setting, from the control to the unit's register and back to the
+''' label after the next worker pass.
 ''' </summary>
 Public Class LaserTests
 

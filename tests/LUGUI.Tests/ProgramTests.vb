@@ -1,6 +1,5 @@
 ''' <summary>
-''' Jobs 1 and 17 through the program's own start, job 18 the log file, job 19 COM_LAN's block
-''' reads.
+''' The program's own start and close, the log file, and COM_LAN's block reads.
 ''' </summary>
 Public Class ProgramTests
 
